@@ -333,7 +333,6 @@ Partial Class EMR_DischargeApproval
                     txtApprovedby.Value = "" : hidtxtApprovedby.Value = ""
                     If Len(Request("DoCode")) > 0 Then
                         Dim tbldoctinfo As New DataTable
-                        Dim objdoctor As New DoctorBLL
                         tbldoctinfo = objdoctor.GetDoctorInfo(Request("DoCode"))
                         If tbldoctinfo.Rows.Count > 0 Then
                             txtApprovedby.Value = tbldoctinfo.Rows(0).Item("Doc_Name") & ""
