@@ -11,7 +11,8 @@ run=${TMPDIR:-/tmp}/discharge-approval-$PORT
 build() {
     npm ci --no-audit --no-fund
     mkdir -p src/Scripts src/CSS
-    cp node_modules/jquery/dist/jquery.min.js node_modules/jquery-datetimepicker/build/jquery.datetimepicker.full.min.js src/Scripts/
+    cp node_modules/jquery/dist/jquery.min.js node_modules/php-date-formatter/js/php-date-formatter.min.js \
+       node_modules/jquery-mousewheel/jquery.mousewheel.js node_modules/jquery-datetimepicker/build/jquery.datetimepicker.min.js src/Scripts/
     cp node_modules/jquery-datetimepicker/build/jquery.datetimepicker.min.css src/CSS/jquery.datetimepicker.css
     dotnet build src/App.vbproj
     dotnet build stubs/Stubs.vbproj
