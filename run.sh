@@ -7,6 +7,7 @@ set -euo pipefail
 cd "$(dirname "$0")"
 export PORT=${PORT:-8080} FASTCGI_PORT=${FASTCGI_PORT:-9000}
 run=${TMPDIR:-/tmp}/discharge-approval-$PORT
+mkdir -p "$run"
 
 build() {
     npm ci --no-audit --no-fund
@@ -25,7 +26,6 @@ database() {
 
 start() {
     database
-    mkdir -p "$run"
     sed -e "s#@PORT@#$PORT#; s#@FASTCGI_PORT@#$FASTCGI_PORT#; s#@ROOT@#$PWD/src#; s#@RUN@#$run#" nginx.conf > "$run/nginx.conf"
     trap 'trap - EXIT; kill $(jobs -p) 2> /dev/null; wait' EXIT INT TERM
     TMPDIR=$run fastcgi-mono-server4 /applications=/:"$PWD/src/" /socket=tcp:127.0.0.1:"$FASTCGI_PORT" &
@@ -39,7 +39,8 @@ test() {
     start &
     local site=$! status=0
     for _ in $(seq 120); do curl -sf -o /dev/null "http://127.0.0.1:$PORT/SignIn.ashx?ReturnUrl=/" && break; sleep 1; done
-    dotnet test tests || status=$?
+    dotnet test tests | tee "$run/test.log" || status=$?
+    sed -nE 's/.*Failed: *([0-9]+), Passed: *([0-9]+).*/\2 passed, \1 failed/p' "$run/test.log"
     kill "$site"
     wait "$site" || true
     return $status
