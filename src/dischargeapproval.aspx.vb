@@ -358,7 +358,7 @@ Partial Class EMR_DischargeApproval
             End If
 
             'Discharge Date
-            If Not IsDBNull(tbl.Rows(0).Item("DSC_APPROVAL")) AndAlso tbl.Rows(0).Item("DSC_APPROVAL") = "Y" And _DisStatus = False Then
+            If tbl.Rows.Count > 0 AndAlso Not IsDBNull(tbl.Rows(0).Item("DSC_APPROVAL")) AndAlso tbl.Rows(0).Item("DSC_APPROVAL") = "Y" And _DisStatus = False Then
                 If IsDBNull(tbl.Rows(0).Item("IPD_DISC")) = False Then
                     SelDate = tbl.Rows(0).Item("IPD_DISC")
                 Else
@@ -390,6 +390,8 @@ Partial Class EMR_DischargeApproval
         Dim objDsry As New Cylaza.Mediware.CAS.Core.DischargeSummaryDto
         Dim objDs As New DischargeSummaryBLL
         Try
+            LoadSpecificRights()
+            If Request("NeedRights") = "Y" AndAlso hidSpecificrights.Value <> "Y" Then Exit Sub
             If hidDsSlno.Value <> "" Then
                 objDsry.DSSlno = hidDsSlno.Value
                 objDsry.ApprovedDocode = ""   'Approved by
@@ -542,6 +544,7 @@ Partial Class EMR_DischargeApproval
             End If
         Catch ex As Exception
             _genfun.AddToLogFile("Method : " & MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
+            RunScript("ShowError('Error','Save failed')", True)
         End Try
 
     End Sub

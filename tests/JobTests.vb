@@ -40,6 +40,10 @@ Public Class JobTests
 
     <Fact>
     Public Sub CancelClearsTheApproval()
+        Dim ravi = New Browser("U2", "Ravi").Open("IP002", switches:="&NeedRights=Y")
+        ravi.AsyncPost("btnCancel")
+        Assert.Equal("Y", Summary("DSC_APPROVAL", 2))
+        ravi.PostBack("btnDSUser")
         Dim response = New Browser("U1", "Asha").Open("IP002").AsyncPost("btnCancel")
         Assert.Contains("ShowError('Info','Approval Cancelled')", response)
         Assert.Equal("N", Summary("DSC_APPROVAL", 2))
