@@ -38,7 +38,7 @@ Partial Class EMR_DischargeApproval
                 _genfun.RunScript(Me, "Tabledeptheadstyle();")
                 _genfun.RunScript(Me, "showdepartmentlist();")
                 If Not IsPostBack Then
-                    Dim Ret As Boolean = objDsry.UpdateTrslno(Request("TrSlno"), Request("IpNo"), Request("DoCode"))
+                    objDsry.UpdateTrslno(Request("TrSlno"), Request("IpNo"), Request("DoCode"))
                 End If
                 Dim objBl As New IPDischargeBLL
                 Dim table As New DataTable
@@ -61,8 +61,7 @@ Partial Class EMR_DischargeApproval
 
     Protected Sub btnDSUser_ServerClick(sender As Object, e As EventArgs) Handles btnDSUser.ServerClick
         Dim objBl As New IPDischargeBLL
-        Dim table As New DataTable
-        table = objBl.CheckDSOpenUser(Request("Pt_No"), Request("IPNO"), Request("CvSlno"), "C")
+        objBl.CheckDSOpenUser(Request("Pt_No"), Request("IPNO"), Request("CvSlno"), "C")
     End Sub
 
 #End Region
@@ -333,7 +332,7 @@ Partial Class EMR_DischargeApproval
                     txtApprovedby.Value = "" : hidtxtApprovedby.Value = ""
                     If Len(Request("DoCode")) > 0 Then
                         Dim tbldoctinfo As New DataTable
-                        tbldoctinfo = objdoctor.GetDoctorInfo(Request("DoCode"))
+                        tbldoctinfo = ObjDoctor.GetDoctorInfo(Request("DoCode"))
                         If tbldoctinfo.Rows.Count > 0 Then
                             txtApprovedby.Value = tbldoctinfo.Rows(0).Item("Doc_Name") & ""
                             hidtxtApprovedby.Value = Request("DoCode")
